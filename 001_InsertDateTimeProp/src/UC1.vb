@@ -31,6 +31,7 @@ Public Class UC1
     Public Sub New()
         InitializeComponent()
         AddHandler cmdChooseHotkeys.Click, AddressOf cmdChooseHotkeys_Click
+        AddHandler cmdChooseHotkeys.MouseMove, AddressOf cmdChooseHotkeys_MouseMove
     End Sub
 
     ''' <summary>
@@ -494,6 +495,19 @@ ErrorHandler:
 
     End Sub
 
+
+    ''' <summary>
+    ''' The hotkey chosen in the dialog is held and shown in lblHotkey, whose change marks the page
+    ''' dirty; Apply stores its text. Cancel changes nothing.
+    ''' </summary>
+    Private Sub cmdChooseHotkeys_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+        Dim frm As New frmChooseHotkey
+        If frm.ShowDialog() = System.Windows.Forms.DialogResult.OK AndAlso frm.Keystroke IsNot Nothing Then
+            m_hotkeyKeystroke = frm.Keystroke
+            lblHotkey.Text = m_hotkeyKeystroke.ToString()
+        End If
+        frm.Dispose()
+    End Sub
 
     Private Sub cmdChooseHotkeys_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs)
         HandleMouseMove(cmdChooseHotkeys.Name)

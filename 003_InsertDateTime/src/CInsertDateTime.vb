@@ -130,7 +130,7 @@ ErrHandler:
         enableHotkeys = GetSetting(YSUtil_GetAppTitle(), m_section, "EnableHotkey", 0)
         If enableHotkeys = 0 Then Exit Function
 
-        keystroke = GetSetting(YSUtil_GetAppTitle(), m_section, "HotKeyKeystroke", 117)
+        keystroke = GetSetting(YSUtil_GetAppTitle(), m_section, "HotkeyKeystrokeDisplay", "F6")
         theHotkey = YSUtil_ConvertToHotkey(keystroke)
         m_engine.YSAddHotkey(Me, theHotkey)
     End Function
@@ -203,7 +203,7 @@ ErrHandler:
         keystroke = ""
         enableHotkeys = GetSetting(YSUtil_GetAppTitle(), m_section, "EnableHotkey", 0)
         If enableHotkeys Then
-            keystroke = GetSetting(YSUtil_GetAppTitle(), m_section, "HotKeyKeystroke", 117)
+            keystroke = GetSetting(YSUtil_GetAppTitle(), m_section, "HotkeyKeystrokeDisplay", "F6")
             theHotkey = YSUtil_ConvertToHotkey(keystroke)
             m_engine.YSAddHotkey(Me, theHotkey)
         End If

@@ -66,7 +66,7 @@ L0:
 
 
 
-        rng = doc.Range
+        rng = doc.Application.Selection.Range
 
         insp.EditorType = Outlook.OlEditorType.olEditorWord
 

@@ -521,4 +521,9 @@ ProcError:
         frm.Show()
     End Sub
 
+    Private Sub WriteToLog(ByVal functionName As String, ByVal message As String)
+        Dim objLog As New CLog
+        objLog.SaveMessage("ElnetoSoftware", functionName, message, False)
+    End Sub
+
 End Class
