@@ -15,7 +15,7 @@ Namespace ElnetoRegistration
         ''' </summary>
         Public Function ModuleCanRun(ByVal engine As Object, ByVal friendlyName As String, ByVal section As String) As Boolean
             Text = friendlyName & " - Licence"
-            Controls.Add(New Label With {.Dock = DockStyle.Fill, .Text = "The licence of " & friendlyName & " could not be confirmed."})
+            Controls.Add(New Label With {.Dock = DockStyle.Fill, .UseMnemonic = False, .Text = "The licence of " & friendlyName & " could not be confirmed."})
             Show()
             Return False
         End Function
@@ -46,7 +46,7 @@ Namespace ElnetoRegistration
 
         Protected Overrides Sub OnLoad(ByVal e As EventArgs)
             Text = friendlyName & " - Trial"
-            Controls.Add(New Label With {.Dock = DockStyle.Fill, .Text = "The trial of " & friendlyName & " has ended."})
+            Controls.Add(New Label With {.Dock = DockStyle.Fill, .UseMnemonic = False, .Text = "The trial of " & friendlyName & " has ended."})
             MyBase.OnLoad(e)
         End Sub
     End Class
