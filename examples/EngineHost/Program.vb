@@ -213,8 +213,10 @@ Public Class OptionsDialog
         Dim ok As New Button With {.Text = "OK", .DialogResult = DialogResult.OK}
         Dim cancel As New Button With {.Text = "Cancel", .DialogResult = DialogResult.Cancel}
         AddHandler ok.Click, Sub() If m_page.Dirty Then m_page.Apply()
-        AddHandler m_apply.Click, Sub() m_page.Apply()
-        AddHandler m_apply.Click, Sub() OnStatusChange()
+        AddHandler m_apply.Click, Sub()
+                                      m_page.Apply()
+                                      OnStatusChange()
+                                  End Sub
         Dim buttons As New FlowLayoutPanel With {.Dock = DockStyle.Bottom, .FlowDirection = FlowDirection.RightToLeft, .Height = 34}
         buttons.Controls.AddRange({m_apply, cancel, ok})
         Controls.AddRange({page, buttons, m_status})
