@@ -198,7 +198,7 @@ Public Class OptionsDialog
     Inherits Form
 
     Private ReadOnly m_page As IModulePropAPI
-    Private ReadOnly m_status As New Label With {.Dock = DockStyle.Bottom, .BorderStyle = BorderStyle.Fixed3D}
+    Private ReadOnly m_status As New Label With {.Dock = DockStyle.Bottom, .BorderStyle = BorderStyle.Fixed3D, .UseMnemonic = False}
     Private ReadOnly m_apply As New Button With {.Text = "&Apply", .Enabled = False}
 
     Public ReadOnly Property engine() As IEngineAPI
