@@ -4,10 +4,6 @@
 ' item whose body is a stand-in Word document.
 Namespace Microsoft.Office.Interop.Outlook
 
-    Public Enum OlEditorType
-        olEditorWord = 4
-    End Enum
-
     Public Class Application
         Private m_activeInspector As Inspector
 
@@ -44,8 +40,6 @@ Namespace Microsoft.Office.Interop.Outlook
         End Sub
 
         Public ReadOnly Property WordEditor() As Object = New Word.Document
-
-        Public Property EditorType() As OlEditorType = OlEditorType.olEditorWord
 
         ''' <summary>
         ''' Brings the inspector forward: it becomes the application's active inspector.

@@ -133,6 +133,11 @@ Public Class InsertDateTimeTests
         Threading.Thread.Sleep(1100)
         m_module.YSMenuAction(1, False)
         Assert.That(BodyOf(item), [Is].EqualTo(Format(Now, "HH") & ";" & Format(Now, "HH") & ";"))
+
+        ' The last insert came just before the masked tick count went back to 0.
+        m_module.GetType().GetField("m_lastTickCount", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(m_module, Integer.MaxValue)
+        m_module.YSMenuAction(1, False)
+        Assert.That(BodyOf(item), [Is].EqualTo(Format(Now, "HH") & ";" & Format(Now, "HH") & ";" & Format(Now, "HH") & ";"))
     End Sub
 
     <Test>

@@ -9,9 +9,13 @@ Public Class InspectorTextTests
 
     <Test>
     Public Sub BeforeTheNextEmailHeader()
-        Dim reply As Outlook.MailItem = NewMail(m_olApp, "Hi" & vbCr & vbCr & vbCr & vbCr & "From: Ann" & vbCr & "Old text")
+        Dim reply As Outlook.MailItem = NewMail(m_olApp, "Hi" & vbCr & "Thanks" & vbCr & vbCr & "From: Ann" & vbCr & "Old text")
         Assert.That(m_text.InsertTextBeforeNextEmailHeader(reply.GetInspector, "NEW"), [Is].True)
-        Assert.That(BodyOf(reply), [Is].EqualTo("Hi" & vbCr & vbCr & "NEW" & vbCr & vbCr & "From: Ann" & vbCr & "Old text"))
+        Assert.That(BodyOf(reply), [Is].EqualTo("Hi" & vbCr & "Thanks" & vbCr & "NEW" & vbCr & vbCr & vbCr & "From: Ann" & vbCr & "Old text"))
+
+        Dim secondHeader As Outlook.MailItem = NewMail(m_olApp, "Hi" & vbCr & "From: Ann")
+        Assert.That(MessagesAnswered("OK", Sub() m_text.InsertTextBeforeNextEmailHeader(secondHeader.GetInspector, "NEW")), [Is].Empty)
+        Assert.That(BodyOf(secondHeader), [Is].EqualTo("NEW" & vbCr & vbCr & "Hi" & vbCr & "From: Ann"))
 
         Dim forward As Outlook.MailItem = NewMail(m_olApp, "-----Original Message-----" & vbCr & "Old text")
         Assert.That(m_text.InsertTextBeforeNextEmailHeader(forward.GetInspector, "NEW"), [Is].True)

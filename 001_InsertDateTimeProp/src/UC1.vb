@@ -103,11 +103,11 @@ ErrorHandler:
     End Sub
 
     Private Sub cboTimeFormat_DropDown(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cboTimeFormat.DropDown
-        SetDirty()
+        If GetSetting(CYSUtil.YSUtil_GetAppTitle(), m_section, "TimeFormat", "") <> cboTimeFormat.Text Then SetDirty()
     End Sub
 
     Private Sub cboDateFormat_DropDown(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cboDateFormat.DropDown
-        SetDirty()
+        If GetSetting(CYSUtil.YSUtil_GetAppTitle(), m_section, "DateFormat", "") <> cboDateFormat.Text Then SetDirty()
     End Sub
 
     Private Sub lblHotkey_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles lblHotkey.TextChanged

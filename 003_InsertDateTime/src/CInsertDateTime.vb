@@ -281,15 +281,15 @@ ErrHandler:
         tickCount = CInt(Environment.TickCount() And Integer.MaxValue)
 
         ' TickCount increases from 0 -> 2,147,483,647 -> -2,147,483,648 -> -1 back to 0, where 0 to 2147483647
-        '  represents 24.8 days.  Shouldn't be too many occasions where we count that long ;)
-        If tickCount - m_lastTickCount < 1000 Then
+        '  represents 24.8 days.  The same mask on the difference keeps it right across the wrap.
+        If ((tickCount - m_lastTickCount) And Integer.MaxValue) < 1000 Then
             'ignore the duplicate hotkey event
             WriteToLog(m_section, "Duplicate hotkeys detected, skipping...")
             ' Any call within 1000 ms of the last accepted one is dropped. The button, menu and
             ' hotkey all come through here, so they share this one-second window.
             Return
         End If
-        WriteToLog(m_section, "Time since last keystroke: " & CStr(tickCount - m_lastTickCount))
+        WriteToLog(m_section, "Time since last keystroke: " & CStr((tickCount - m_lastTickCount) And Integer.MaxValue))
         ' Only accepted calls move the reference time, so holding a key down cannot keep pushing
         ' the window forward.
         m_lastTickCount = tickCount

@@ -68,8 +68,6 @@ L0:
 
         rng = doc.Application.Selection.Range
 
-        insp.EditorType = Outlook.OlEditorType.olEditorWord
-
 
         ' SendKeys types into whatever window has focus, so the inspector is brought forward
         ' first.
@@ -285,7 +283,7 @@ L0:
             If sInputText.StartsWith("From:") _
                         Or sInputText.StartsWith("-----Original Message") Then
 
-                If lPara >= 2 Then
+                If lPara > 2 Then
 
                     ' The text is anchored two paragraphs above the header, for example header at
                     ' paragraph 5 gives paragraph 3.
@@ -295,13 +293,17 @@ L0:
 
                     rng.InsertParagraphAfter()
                     rng.InsertParagraphAfter()
+
+                    ' InsertParagraphAfter extends rng over the new paragraphs, so the first new one
+                    ' is fetched before writing, and the anchor paragraph keeps its text.
+                    rng = doc.Paragraphs(lNewPara + 1).Range
                     rng.Text = textToInsert
                     rng.InsertParagraphAfter()
 
                 Else
 
-                    ' The header is the first paragraph, so empty paragraphs are opened above it
-                    ' and the text goes into the new first paragraph.
+                    ' The header is one of the first two paragraphs, so empty paragraphs are opened
+                    ' above the first one and the text goes into the new first paragraph.
                     lNewPara = 1
 
                     rng = doc.Paragraphs(lNewPara).Range

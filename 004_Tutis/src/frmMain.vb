@@ -467,6 +467,7 @@ ProcError:
                     frm.lblInstructions.Text = helpForControl & " " & individualVersion & " " & optionalItem
                     Dim result As MsgBoxResult
                     result = frm.ShowDialog()
+                    frm.Dispose()
 
                     If result = MsgBoxResult.Yes Then
                         errLine = 16
