@@ -11,12 +11,10 @@ Namespace XDMessaging
     End Enum
 
     Public Class DataGram
-        Public Sub New(ByVal channel As String, ByVal message As String)
-            Me.Channel = channel
+        Public Sub New(ByVal message As String)
             Me.Message = message
         End Sub
 
-        Public ReadOnly Property Channel() As String
         Public ReadOnly Property Message() As String
     End Class
 
@@ -117,7 +115,7 @@ Namespace XDMessaging
                         End Try
                         Dim message As String = File.ReadAllText(taken)
                         File.Delete(taken)
-                        RaiseEvent MessageReceived(Me, New XDMessageEventArgs(New DataGram(channelName, message)))
+                        RaiseEvent MessageReceived(Me, New XDMessageEventArgs(New DataGram(message)))
                     Next
                 Next
             Finally
