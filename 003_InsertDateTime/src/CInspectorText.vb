@@ -11,9 +11,9 @@ Public Class CInspectorText
     Public Function InsertTextAtCurrentPosition(ByRef olMailItem As Outlook.MailItem _
                                                        , ByVal textToInsert As String) As Boolean
 
-        ' Any error jumps to L0, which shows a message box and returns the last retval, normally
-        ' False.
-        On Error GoTo L0
+        ' Any error jumps to ErrHandler, which shows a message box and returns the last retval,
+        ' normally False.
+        On Error GoTo ErrHandler
 
         Dim retval As Boolean = False
         ' lLineNumber is a step marker shown in the error message, not a source line number.
@@ -35,7 +35,7 @@ Public Class CInspectorText
 
         ' Returning here keeps the success path from falling into the error handler below.
         Return retval
-L0:
+ErrHandler:
 
         YSUtil_MsgBox("Error occurred at line " & CStr(lLineNumber) _
                     & ".  Reason: " & Err.Description, vbOK _
@@ -52,7 +52,7 @@ L0:
     Public Function InsertTextAtCurrentPosition(ByRef insp As Outlook.Inspector _
                                              , ByVal textToInsert As String) As Boolean
 
-        On Error GoTo L0
+        On Error GoTo ErrHandler
 
         Dim retval As Boolean = False
 
@@ -87,7 +87,7 @@ L0:
         rng = Nothing
         doc = Nothing
         Return True
-L0:
+ErrHandler:
 
         YSUtil_MsgBox("Error occurred at line " & CStr(lLineNumber) _
                     & ".  Reason: " & Err.Description, vbOK _
@@ -102,7 +102,7 @@ L0:
     Public Function InsertTextAtStart(ByRef insp As Outlook.Inspector _
                                              , ByVal textToInsert As String) As Boolean
 
-        On Error GoTo L0
+        On Error GoTo ErrHandler
 
         Dim retval As Boolean = False
 
@@ -133,7 +133,7 @@ L0:
         rng = Nothing
         doc = Nothing
         Return True
-L0:
+ErrHandler:
 
         YSUtil_MsgBox("Error occurred at line " & CStr(lLineNumber) _
                     & ".  Reason: " & Err.Description, vbOK _
@@ -148,7 +148,7 @@ L0:
     Public Function InsertTextAtStart(ByRef olMailItem As Outlook.MailItem _
                                            , ByVal textToInsert As String) As Boolean
 
-        On Error GoTo L0
+        On Error GoTo ErrHandler
 
         Dim retval As Boolean = False
         Dim lLineNumber As Integer = 2
@@ -166,7 +166,7 @@ L0:
 
         Return retval
 
-L0:
+ErrHandler:
 
         YSUtil_MsgBox("Error occurred at line " & CStr(lLineNumber) _
                     & ".  Reason: " & Err.Description, vbOK _
@@ -182,7 +182,7 @@ L0:
     Public Function InsertTextAtEnd(ByRef insp As Outlook.Inspector _
                                              , ByVal textToInsert As String) As Boolean
 
-        On Error GoTo L0
+        On Error GoTo ErrHandler
 
         Dim retval As Boolean = False
 
@@ -206,7 +206,7 @@ L0:
 
         doc = Nothing
         Return True
-L0:
+ErrHandler:
 
         YSUtil_MsgBox("Error occurred at line " & CStr(lLineNumber) _
                     & ".  Reason: " & Err.Description, vbOK _
@@ -221,7 +221,7 @@ L0:
     Public Function InsertTextAtEnd(ByRef olMailItem As Outlook.MailItem _
                                                 , ByVal textToInsert As String) As Boolean
 
-        On Error GoTo L0
+        On Error GoTo ErrHandler
 
         Dim retval As Boolean = False
         Dim lLineNumber As Integer = 2
@@ -238,7 +238,7 @@ L0:
         insp = Nothing
         Return retval
 
-L0:
+ErrHandler:
 
         YSUtil_MsgBox("Error occurred at line " & CStr(lLineNumber) _
                     & ".  Reason: " & Err.Description, vbOK _
@@ -254,7 +254,7 @@ L0:
     Public Function InsertTextBeforeNextEmailHeader(ByRef insp As Outlook.Inspector _
                                                   , ByVal textToInsert As String) As Boolean
 
-        On Error GoTo L0
+        On Error GoTo ErrHandler
 
         Dim retval As Boolean = False
 
@@ -340,7 +340,7 @@ L0:
         doc = Nothing
 
         Return retval
-L0:
+ErrHandler:
 
         YSUtil_MsgBox("Error occurred at line " & CStr(lLineNumber) _
                     & ".  Reason: " & Err.Description, vbOK _
@@ -355,7 +355,7 @@ L0:
     Public Function InsertTextBeforeNextEmailHeader(ByRef olMailItem As Outlook.MailItem _
                                                 , ByVal textToInsert As String) As Boolean
 
-        On Error GoTo L0
+        On Error GoTo ErrHandler
 
         Dim retval As Boolean = False
         Dim lLineNumber As Integer = 2
@@ -371,7 +371,7 @@ L0:
         insp = Nothing
         Return retval
 
-L0:
+ErrHandler:
 
         YSUtil_MsgBox("Error occurred at line " & CStr(lLineNumber) _
                     & ".  Reason: " & Err.Description, vbOK _
