@@ -270,7 +270,7 @@ ErrHandler:
         Dim timeText As String
         Dim pos As Integer
         Dim z As Integer
-        Dim oInsertDateTime As CInspectorText
+        Dim inspectorText As CInspectorText
         Dim location As String
         Dim result As Boolean
         Dim currentLine As Integer
@@ -353,20 +353,20 @@ ErrHandler:
         ' This is logged under "Hotkey" whatever triggered the insert.
         WriteToLog("Hotkey", "Inserting text: " & insertText)
 
-        oInsertDateTime = New CInspectorText
+        inspectorText = New CInspectorText
         ' The location is compared with case sensitivity. Any value other than "bottom" or "top",
         ' "Top" included, inserts at the cursor.
         location = GetSetting(YSUtil_GetAppTitle(), m_section, "InsertLocation", "top")
 
         ' insert the data
         If location = "bottom" Then
-            result = oInsertDateTime.InsertTextAtEnd(m_engine.olApp.ActiveInspector(), insertText)
+            result = inspectorText.InsertTextAtEnd(m_engine.olApp.ActiveInspector(), insertText)
         ElseIf location = "top" Then
-            result = oInsertDateTime.InsertTextAtStart(m_engine.olApp.ActiveInspector(), insertText)
+            result = inspectorText.InsertTextAtStart(m_engine.olApp.ActiveInspector(), insertText)
         Else
-            result = oInsertDateTime.InsertTextAtCurrentPosition(m_engine.olApp.ActiveInspector(), insertText)
+            result = inspectorText.InsertTextAtCurrentPosition(m_engine.olApp.ActiveInspector(), insertText)
         End If
-        oInsertDateTime = Nothing
+        inspectorText = Nothing
 
         WriteToLog("Hotkey", "Inserted text: " & result.ToString())
         Exit Sub
