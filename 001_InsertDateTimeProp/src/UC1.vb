@@ -61,14 +61,8 @@ ErrorHandler:
     ''' text then differs, and the panel becomes dirty.
     ''' </summary>
     Private Sub cboDateFormat_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles cboDateFormat.Validating
-        Dim Cancel As Boolean = eventArgs.Cancel
-
-
         Dim currentValue As String = GetSetting(CYSUtil.YSUtil_GetAppTitle(), m_section, "DateFormat", "")
         If currentValue <> cboDateFormat.Text Then SetDirty()
-
-
-        eventArgs.Cancel = Cancel
     End Sub
 
     ''' <summary>
@@ -76,14 +70,8 @@ ErrorHandler:
     ''' stored, marks the panel dirty.
     ''' </summary>
     Private Sub cboTimeFormat_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles cboTimeFormat.Validating
-        Dim Cancel As Boolean = eventArgs.Cancel
-
-
         Dim currentValue As String = GetSetting(CYSUtil.YSUtil_GetAppTitle(), m_section, "TimeFormat", "")
         If currentValue <> cboTimeFormat.Text Then SetDirty()
-
-
-        eventArgs.Cancel = Cancel
     End Sub
 
     Private Sub chkEnableHotkey_CheckStateChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles chkEnableHotkey.CheckStateChanged
@@ -121,16 +109,13 @@ ErrorHandler:
     ''' is valid.
     ''' </summary>
     Private Sub txtBeforeCrLfPairs_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles txtBeforeCrLfPairs.Validating
-        Dim Cancel As Boolean = eventArgs.Cancel
         If Not IsNumeric(txtBeforeCrLfPairs.Text) Then
             MsgBox(CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 40))
-            Cancel = True
+            eventArgs.Cancel = True
         ElseIf Len(txtBeforeCrLfPairs.Text) > 1 Then
             MsgBox(CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 40))
-            Cancel = True
+            eventArgs.Cancel = True
         End If
-
-        eventArgs.Cancel = Cancel
     End Sub
 
     ''' <summary>
@@ -138,16 +123,13 @@ ErrorHandler:
     ''' message 40 and keeps focus here.
     ''' </summary>
     Private Sub txtAfterCrLfPairs_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles txtAfterCrLfPairs.Validating
-        Dim Cancel As Boolean = eventArgs.Cancel
         If Not IsNumeric(txtAfterCrLfPairs.Text) Then
             MsgBox(CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 40))
-            Cancel = True
+            eventArgs.Cancel = True
         ElseIf Len(txtAfterCrLfPairs.Text) > 1 Then
             MsgBox(CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 40))
-            Cancel = True
+            eventArgs.Cancel = True
         End If
-
-        eventArgs.Cancel = Cancel
     End Sub
 
     Private Sub txtTextFormat_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtTextFormat.TextChanged
@@ -247,8 +229,7 @@ ErrorHandler:
         Dim savedInspectorButtonEnabled As Integer
         Dim savedHotkeyDisplay As String
         Dim newHotkeyDisplay As String
-        Dim tempString As String
-        Dim engineTemp As IEngineAPI
+        Dim location As String
 
         'get old value for hotkey enabled
         savedHotkeyEnabled = GetSetting(CYSUtil.YSUtil_GetAppTitle(), m_section, "EnableHotkey", 0)
@@ -270,14 +251,14 @@ ErrorHandler:
 
         ' The three stored values are "top", "bottom" and "wherever", and LoadValues reads back
         ' the same words. If neither top nor bottom is checked, "wherever" is saved.
-        tempString = "wherever"
+        location = "wherever"
         If optLocationTop.Checked = True Then
-            tempString = "top"
+            location = "top"
         ElseIf optLocationBottom.Checked = True Then
-            tempString = "bottom"
+            location = "bottom"
         End If
 
-        SaveSetting(CYSUtil.YSUtil_GetAppTitle(), m_section, "InsertLocation", tempString)
+        SaveSetting(CYSUtil.YSUtil_GetAppTitle(), m_section, "InsertLocation", location)
 
         newHotkeyDisplay = ""
         ' The keystroke display is written only when a keystroke object is held, so a missing
@@ -291,15 +272,11 @@ ErrorHandler:
         ' compared to the saved Integer directly. If no keystroke is held, newHotkeyDisplay stays
         ' "". Any non-empty saved display then counts as a change and triggers RefreshHotkey.
         If (savedHotkeyEnabled <> chkEnableHotkey.CheckState) Or savedHotkeyDisplay <> newHotkeyDisplay Then
-            engineTemp = TryCast(m_host.engine, IEngineAPI)
-            engineTemp.YSSendMessageToModule(m_section, "RefreshHotkey")
-            engineTemp = Nothing
+            TryCast(m_host.engine, IEngineAPI).YSSendMessageToModule(m_section, "RefreshHotkey")
         End If
 
         If savedInspectorButtonEnabled <> chkEnableInspectorButton.CheckState Then
-            engineTemp = TryCast(m_host.engine, IEngineAPI)
-            engineTemp.YSSendMessageToModule(m_section, "RefreshInspectorButton")
-            engineTemp = Nothing
+            TryCast(m_host.engine, IEngineAPI).YSSendMessageToModule(m_section, "RefreshInspectorButton")
         End If
 
         m_isDirty = False
@@ -312,11 +289,9 @@ ErrorHandler:
         On Error GoTo ErrorHandler
 
         'for adding drop down items and default values
-        Dim temp As String
-        Dim tempString As String
+        Dim savedValue As String
+        Dim textFormat As String
 
-        Dim lastStep As Integer = 2
-        
         cboDateFormat.Items.Add("M/d/yy")
         cboDateFormat.Items.Add("d/M/yy")
         cboDateFormat.Items.Add("MM/dd/yy")
@@ -345,14 +320,11 @@ ErrorHandler:
 
         cboTimeFormat.Text = GetSetting(CYSUtil.YSUtil_GetAppTitle(), m_section, "TimeFormat", "h:mm tt")
 
-        lastStep = 3
-        
         ' "Not Found" can only come back when TextFormat was never saved. That is taken as the
         ' first run, and every setting is seeded with its default before the controls read them
         ' back.
-        tempString = GetSetting(CYSUtil.YSUtil_GetAppTitle(), m_section, "TextFormat", "Not Found")
-        lastStep = 4
-        If tempString = "Not Found" Then
+        textFormat = GetSetting(CYSUtil.YSUtil_GetAppTitle(), m_section, "TextFormat", "Not Found")
+        If textFormat = "Not Found" Then
             SaveSetting(CYSUtil.YSUtil_GetAppTitle(), m_section, "EnableHotkey", 0)
             SaveSetting(CYSUtil.YSUtil_GetAppTitle(), m_section, "EnableInspectorButton", 1)
             SaveSetting(CYSUtil.YSUtil_GetAppTitle(), m_section, "TextFormat", "<Date> <Time> (<Author>): ")
@@ -366,34 +338,29 @@ ErrorHandler:
             SaveSetting(CYSUtil.YSUtil_GetAppTitle(), m_section, "HotKeyDisplay", "F6 key")
             SaveSetting(CYSUtil.YSUtil_GetAppTitle(), m_section, "HotKeyMods", "0")
         End If
-        lastStep = 6
         chkEnableHotkey.CheckState = CInt(GetSetting(CYSUtil.YSUtil_GetAppTitle(), m_section, "EnableHotkey", 0))
-        lastStep = 8
         chkEnableInspectorButton.CheckState = CInt(GetSetting(CYSUtil.YSUtil_GetAppTitle(), m_section, "EnableInspectorButton", 1))
 
         txtTextFormat.Text = GetSetting(CYSUtil.YSUtil_GetAppTitle(), m_section, "TextFormat", "<Date> <Time> (<Author>): ")
-        lastStep = 10
         txtBeforeCrLfPairs.Text = GetSetting(CYSUtil.YSUtil_GetAppTitle(), m_section, "BeforeCrLfPairs", "0")
-        lastStep = 12
         txtAfterCrLfPairs.Text = GetSetting(CYSUtil.YSUtil_GetAppTitle(), m_section, "AfterCrLfPairs", "0")
-        lastStep = 14
         ' "top" and "bottom" select those options. Any other stored text, including "wherever",
         ' selects the cursor-position option.
-        temp = GetSetting(CYSUtil.YSUtil_GetAppTitle(), m_section, "InsertLocation", "top")
-        If temp = "top" Then
+        savedValue = GetSetting(CYSUtil.YSUtil_GetAppTitle(), m_section, "InsertLocation", "top")
+        If savedValue = "top" Then
             optLocationTop.Checked = True
-        ElseIf temp = "bottom" Then
+        ElseIf savedValue = "bottom" Then
             optLocationBottom.Checked = True
         Else
             optLocationWherever.Checked = True
         End If
 
         'load hotkey beneath host
-        temp = GetSetting(CYSUtil.YSUtil_GetAppTitle(), m_section, "HotkeyKeystrokeDisplay", "F6")
-        m_hotkeyKeystroke = CYSUtil.YSUtil_ConvertToHotkey(temp)
+        savedValue = GetSetting(CYSUtil.YSUtil_GetAppTitle(), m_section, "HotkeyKeystrokeDisplay", "F6")
+        m_hotkeyKeystroke = CYSUtil.YSUtil_ConvertToHotkey(savedValue)
 
         'show
-        lblHotkey.Text = temp
+        lblHotkey.Text = savedValue
         Exit Sub
         
 ErrorHandler:
@@ -401,15 +368,13 @@ ErrorHandler:
     End Sub
 
     Public Function SendPropMessage(ByRef theMessage As String, ByRef theData As String) As String Implements IModulePropAPI.SendPropMessage
-        Dim tempResult As String
         ' Clearing m_lastHotHelp makes the next hover over any control resend its help text, even
         ' over the control shown last.
         If theMessage = "ResetHelpText" Then
             m_lastHotHelp = ""
         End If
 
-        tempResult = "ok"
-        SendPropMessage = tempResult
+        SendPropMessage = "ok"
     End Function
 
     ''' <summary>
