@@ -49,7 +49,7 @@ Public Class frmMain
         InitializeMode(XDTransportMode.Compatibility)
 
         GiveFocusBack()
-        m_broadcast.SendToChannel("OutlookCommand", m_commandReady.ToString() & Me.Handle.ToString())
+        m_broadcast.SendToChannel("OutlookCommand", m_commandReady & Me.Handle.ToString())
         Me.Visible = False
         Cursor.Current = Cursors.Default
         Exit Sub
@@ -79,9 +79,7 @@ ProcError:
     Private Sub OnMessageReceived(ByVal sender As Object, ByVal e As XDMessageEventArgs) Handles m_listener.MessageReceived
         On Error GoTo ProcError
 
-        Dim commandMessage As String = e.DataGram.Message
-
-        m_queue.Enqueue(commandMessage)
+        m_queue.Enqueue(e.DataGram.Message)
 
         Exit Sub
 ProcError:
@@ -131,7 +129,7 @@ ProcError:
             Case m_commandCheckForUpdatesShowProgress
                 CheckForUpgrades(myCommandData, True)
             Case m_commandReady
-                m_broadcast.SendToChannel("OutlookCommand", m_commandReady.ToString() & Me.Handle.ToString())
+                m_broadcast.SendToChannel("OutlookCommand", m_commandReady & Me.Handle.ToString())
             Case m_commandExit
                 Me.Close()
                 Application.Exit()
@@ -152,45 +150,43 @@ ProcError:
 
         CheckForSecurity = False
         Dim section As String
-        Dim friendlyName As String
         Dim ctr As Integer
-        Dim tempName As String
+        Dim moduleName As String
         Dim theNames() As String
         Dim currentFriendlyName As String
         Dim addInId As Integer
 
         Dim errLine As Integer = 10
-        Dim myString() As String = New String(0) {"; "}
+        Dim separators() As String = New String(0) {"; "}
 
-        friendlyName = commandData
         errLine = 12
-        theNames = friendlyName.Split(myString, System.StringSplitOptions.RemoveEmptyEntries)
+        theNames = commandData.Split(separators, System.StringSplitOptions.RemoveEmptyEntries)
         Dim allowed As Boolean
         allowed = False
 
-        WriteToLog("Tick", "Names: " & friendlyName)
+        WriteToLog("Tick", "Names: " & commandData)
 
         For ctr = 0 To theNames.Length - 1 Step 3
-            tempName = theNames(ctr)
-            Select Case tempName
+            moduleName = theNames(ctr)
+            Select Case moduleName
                 Case "ElnetoSoftwareEngine"
                 Case Else
                     currentFriendlyName = theNames(ctr + 1)
                     section = theNames(ctr + 2)
-                    addInId = CInt(GetSetting(CYSUtil.YSUtil_GetAppTitle(), tempName, "AddInId", 0))
+                    addInId = CInt(GetSetting(CYSUtil.YSUtil_GetAppTitle(), moduleName, "AddInId", 0))
 
                     If addInId = m_addInIdContactsSortOrder Or addInId = m_addInIdInternal Then
                         allowed = True
                     ElseIf addInId = m_addInIdDuplicateEliminators Then
                         errLine = 14
-                        CheckDuplicateEliminators(currentFriendlyName, tempName)
+                        CheckDuplicateEliminators(currentFriendlyName, moduleName)
                     Else
                         errLine = 16
-                        allowed = AllowedToRun(currentFriendlyName, tempName, addInId)
+                        allowed = AllowedToRun(currentFriendlyName, moduleName, addInId)
 
                         If Not allowed Then
                             errLine = 18
-                            m_broadcast.SendToChannel("OutlookCommand", m_commandOutlookDisableOneModule & tempName)
+                            m_broadcast.SendToChannel("OutlookCommand", m_commandOutlookDisableOneModule & moduleName)
                         End If
                     End If
 
@@ -215,7 +211,7 @@ ProcError:
         On Error GoTo ProcError
 
         GiveFocusBack = False
-        m_broadcast.SendToChannel("OutlookCommand", m_commandOutlookTakeFocusBack.ToString())
+        m_broadcast.SendToChannel("OutlookCommand", m_commandOutlookTakeFocusBack)
         GiveFocusBack = True
         Exit Function
 ProcError:
@@ -240,7 +236,6 @@ ProcError:
             Dim myName As String
             Dim x As Integer
             Dim isLoaded As Boolean = False
-            isLoaded = False
 
             For x = 1 To My.Application.OpenForms.Count
                 With My.Application.OpenForms.Item(x - 1)
@@ -296,9 +291,9 @@ ProcError:
         CheckDuplicateEliminators = False
         Dim fList As CFileList
         Dim ctr As Integer
-        Dim tempFriendlyName As String
+        Dim moduleName As String
         Dim firstLine As String
-        Dim thisSection As Integer
+        Dim addInId As Integer
         Dim errLine As Integer
         Dim path As String
 
@@ -313,38 +308,38 @@ ProcError:
         For ctr = 1 To fList.FileCount
             WriteToLog("CheckDuplicateEliminators", "Checking " & fList.FileName(ctr))
             errLine = 22
-            tempFriendlyName = fList.FileName(ctr).Substring(0, Len(fList.FileName(ctr)) - 4)
+            moduleName = fList.FileName(ctr).Substring(0, Len(fList.FileName(ctr)) - 4)
             errLine = 24
             path = My.Application.Info.DirectoryPath & "\" & fList.FileName(ctr)
             firstLine = ReadContents(path)
             errLine = 26
             Select Case firstLine
                 Case "Duplicate Appointments Eliminator"
-                    thisSection = 8
+                    addInId = 8
                 Case "Duplicate Contacts Eliminator"
-                    thisSection = 9
+                    addInId = 9
                 Case "Duplicate Email Eliminator"
-                    thisSection = 10
+                    addInId = 10
                 Case "Duplicate Email Eliminator Across Folders"
-                    thisSection = 11
+                    addInId = 11
                 Case "Duplicate Journals Eliminator"
-                    thisSection = 12
+                    addInId = 12
                 Case "Duplicate Notes Eliminator"
-                    thisSection = 13
+                    addInId = 13
                 Case "Duplicate Posts Eliminator"
-                    thisSection = 14
+                    addInId = 14
                 Case "Duplicate Tasks Eliminator"
-                    thisSection = 15
+                    addInId = 15
                 Case "Duplicate Eliminator Bundle", "Eliminator Bundle"
-                    thisSection = m_addInIdDuplicateEliminators
+                    addInId = m_addInIdDuplicateEliminators
             End Select
 
             errLine = 28
-            SaveSetting(CYSUtil.YSUtil_GetAppTitle(), tempFriendlyName, "AddInId", thisSection)
+            SaveSetting(CYSUtil.YSUtil_GetAppTitle(), moduleName, "AddInId", addInId)
             errLine = 30
 
-            If Not AllowedToRun(firstLine, tempFriendlyName, thisSection) Then
-                m_broadcast.SendToChannel("OutlookCommand", m_commandOutlookDisableOneModule & tempFriendlyName)
+            If Not AllowedToRun(firstLine, moduleName, addInId) Then
+                m_broadcast.SendToChannel("OutlookCommand", m_commandOutlookDisableOneModule & moduleName)
             End If
         Next
 
@@ -386,18 +381,17 @@ ProcError:
         Dim ctr As Long
         Dim errLine As Integer = 2
         Dim theNames() As String
-        Dim myIndividualNames() As String
         Dim individualName As String
         Dim individualVersion As String
         Dim individualFriendlyName As String
-        Dim alreadyCheck As String
-        Dim copiedMessage As String
-        Dim myString() As String = New String(0) {"; "}
+        Dim moduleUpgradeAvailable As String
+        Dim sectionUpgradeAvailable As String
+        Dim separators() As String = New String(0) {"; "}
         Dim allPassed As Boolean
-        Dim helpForControl As String
+        Dim versionPrefix As String
         Dim sid As String
         Dim upg As ElnetoRegistration.CUpgrade
-        Dim optionalItem As String
+        Dim versionSuffix As String
 
         If showProgress Then
             Cursor.Current = Cursors.WaitCursor
@@ -410,7 +404,7 @@ ProcError:
         End If
 
         errLine = 4
-        theNames = myCommandData.Split(myString, System.StringSplitOptions.RemoveEmptyEntries)
+        theNames = myCommandData.Split(separators, System.StringSplitOptions.RemoveEmptyEntries)
         section = theNames(0)
         theVersion = theNames(1)
         sid = theNames(2)
@@ -421,36 +415,34 @@ ProcError:
         SaveSetting(CYSUtil.YSUtil_GetAppTitle(), "ElnetoSoftware", "LastUpdateCheck", Today)
 
         upg = New ElnetoRegistration.CUpgrade()
-        alreadyCheck = "Unknown"
-        copiedMessage = upg.IsUpgradeAvailable(section, sid, showProgress)
+        moduleUpgradeAvailable = "Unknown"
+        sectionUpgradeAvailable = upg.IsUpgradeAvailable(section, sid, showProgress)
 
         errLine = 8
-        myIndividualNames = theNames
-
         WriteToLog("CheckForUpgrades", "Names: " & myCommandData)
 
-        For ctr = 3 To myIndividualNames.Length - 1 Step 3
+        For ctr = 3 To theNames.Length - 1 Step 3
             errLine = 10
-            individualName = myIndividualNames(ctr)
-            individualVersion = myIndividualNames(ctr + 1)
-            individualFriendlyName = myIndividualNames(ctr + 2)
+            individualName = theNames(ctr)
+            individualVersion = theNames(ctr + 1)
+            individualFriendlyName = theNames(ctr + 2)
             addInId = CInt(GetSetting(CYSUtil.YSUtil_GetAppTitle(), individualName, "AddInId", 0))
 
             If CBool(GetSetting(CYSUtil.YSUtil_GetAppTitle(), "ElnetoSoftware", individualName, "True")) Then
 
-                If copiedMessage <> "Yes" Then
+                If sectionUpgradeAvailable <> "Yes" Then
                     errLine = 12
-                    alreadyCheck = upg.IsUpgradeAvailable(individualName, individualFriendlyName, showProgress)
+                    moduleUpgradeAvailable = upg.IsUpgradeAvailable(individualName, individualFriendlyName, showProgress)
                 End If
 
-                If copiedMessage = "Yes" Or alreadyCheck = "Yes" Then
+                If sectionUpgradeAvailable = "Yes" Or moduleUpgradeAvailable = "Yes" Then
                     errLine = 14
                     allPassed = False
                     WriteToLog("CheckForUpgrades", "Asking to upgrade")
                     CYSUtil.YSUtil_LoadLanguageStrings(m_langStrings, "ElnetoSoftware")
 
-                    helpForControl = CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 210)
-                    optionalItem = CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 211)
+                    versionPrefix = CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 210)
+                    versionSuffix = CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 211)
 
                     If Me.WindowState = FormWindowState.Minimized Then
                         Me.WindowState = FormWindowState.Normal
@@ -464,7 +456,7 @@ ProcError:
 
                     Dim frm As frmUpgradeAvailable
                     frm = New frmUpgradeAvailable
-                    frm.lblInstructions.Text = helpForControl & " " & individualVersion & " " & optionalItem
+                    frm.lblInstructions.Text = versionPrefix & " " & individualVersion & " " & versionSuffix
                     Dim result As MsgBoxResult
                     result = frm.ShowDialog()
                     frm.Dispose()
