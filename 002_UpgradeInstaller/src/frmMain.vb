@@ -56,32 +56,26 @@ ErrorHandler:
     Private Function ExecuteInstaller() As Boolean
         On Error GoTo ErrorHandler
 
-        Dim ret As Boolean
-        Dim p As Process
-
-        ret = False
         ' The first command-line argument is the installer path.
         Dim cmd As String = My.Application.CommandLineArgs(0)
-        p = System.Diagnostics.Process.Start(cmd)
+        System.Diagnostics.Process.Start(cmd)
 
         Return True
 
 ErrorHandler:
         MsgBox("Error occurred starting installer at " & cmd & ".  Reason: " & Err.Description, _
             MsgBoxStyle.OkCancel, "ExecuteInstaller")
-        Return ret
+        Return False
     End Function
 
     Private Function IsProcessRunning(ByVal processExeName As String) As Boolean
         On Error GoTo ErrorHandler
 
-        Dim ret As Boolean
-        Dim p() As Process
+        Dim processes() As Process
 
-        ret = False
         ' The name is given without ".exe" and is matched without regard to case.
-        p = Process.GetProcessesByName(processExeName)
-        If p.GetLength(0) > 0 Then
+        processes = Process.GetProcessesByName(processExeName)
+        If processes.GetLength(0) > 0 Then
             ' found process
             Return True
         End If
@@ -91,29 +85,27 @@ ErrorHandler:
 
         MsgBox("Error occurred.  Reason: " & Err.Description, MsgBoxStyle.OkOnly, "IsProcessRunning")
 
-        Return ret
+        Return False
     End Function
 
     Function ShutdownTutis() As Boolean
         On Error GoTo ErrorHandler
 
-        Dim RetVal As Boolean, strProfile As String
-
-        RetVal = False
+        Dim strProfile As String
 
         strProfile = GetSetting("ElnetoSoftware", "ElnetoSoftware", "CurrentProfile", "Elneto Software - Outlook")
 
-        Dim s As Integer
+        Dim tutisHwnd As Integer
         ' The companion tool's window handle is stored under the profile name read above; the
         ' default 0 means no handle is recorded, so no message is sent.
-        s = GetSetting(strProfile, "ElnetoSoftware", "TutisHwnd", 0)
-        If s <> 0 Then
+        tutisHwnd = GetSetting(strProfile, "ElnetoSoftware", "TutisHwnd", 0)
+        If tutisHwnd <> 0 Then
             Dim data As New COPYDATASTRUCT
             data.lpData = "Exit"
             ' "Exit" is 4 characters, so cbData is 5; the extra byte counts the terminating null
             ' that the ANSI marshaling of lpData appends.
             data.cbData = data.lpData.Length + 1
-            SendMessage(s, WM_COPYDATA, s, data)
+            SendMessage(tutisHwnd, WM_COPYDATA, tutisHwnd, data)
         End If
 
         Exit Function
